@@ -8,7 +8,7 @@ Public Class Form1
     Dim a As Integer
     Dim b As Integer
 
-    Dim xPosPrim As Integer = Screen.PrimaryScreen.Bounds.Width
+    Dim xPosPrim As Integer = 0
     Dim yPosHPrim As Integer = Screen.PrimaryScreen.Bounds.Height
     Dim MW As Integer = Screen.PrimaryScreen.Bounds.Width
     Dim MH As Integer = Screen.PrimaryScreen.Bounds.Height
@@ -225,6 +225,14 @@ Public Class Form1
         proc2.StartInfo.RedirectStandardOutput = True
         proc2.StartInfo.CreateNoWindow = True
         proc2.Start()
+
+        ' The bars mark what lies outside the 16:9 band; BW1_ProgressChanged moves them with bdr.
+        If CheckBox2.Checked = True Then
+            TopBar.Top = bdr - 304
+            BottomBar.Top = bdr + 720
+            TopBar.Show()
+            BottomBar.Show()
+        End If
 
         Label4.Text = "Gravando"
         BW1.RunWorkerAsync()

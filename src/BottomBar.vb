@@ -1,0 +1,3 @@
+Public Class BottomBar
+
+End Class

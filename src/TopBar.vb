@@ -1,0 +1,3 @@
+Public Class TopBar
+
+End Class
