@@ -3,10 +3,11 @@ Public MustInherit Class Ui
     Implements IDisposable
 
     Protected CapturedDir As String
+    Private ReadOnly answers As New List(Of Timer)
 
     ' Form1 takes its folder from ApplicationData ($XDG_CONFIG_HOME) when it is made: a new one a test.
     Protected Function StartForm() As Form1
-        Dim config = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim config = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "config")
         Directory.CreateDirectory(config)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
         CapturedDir = Path.Combine(config, "Mitadex80", "Captured")
@@ -55,9 +56,10 @@ Public MustInherit Class Ui
     End Sub
 
     ' ShowDialog runs a loop of its own, so the next dialog is answered from a timer on this thread.
-    Protected Shared Sub Answer(act As Action(Of Form))
+    Protected Sub Answer(act As Action(Of Form))
         Dim known = Application.OpenForms.Cast(Of Form).ToList()
         Dim timer As New Timer With {.Interval = 200}
+        answers.Add(timer)
         AddHandler timer.Tick, Sub()
                                    Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso Not known.Contains(f))
                                    If dialog IsNot Nothing Then
@@ -68,7 +70,7 @@ Public MustInherit Class Ui
         timer.Start()
     End Sub
 
-    Protected Shared Sub Reply(result As DialogResult)
+    Protected Sub Reply(result As DialogResult)
         Answer(Sub(dialog) dialog.DialogResult = result)
     End Sub
 
@@ -83,11 +85,10 @@ Public MustInherit Class Ui
     Protected Shared Function Run(file As String, args As String) As String
         Dim info As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p = Process.Start(info)
-            Dim output = p.StandardOutput.ReadToEnd()
             Do Until p.WaitForExit(10)
                 Application.DoEvents()
             Loop
-            Return output
+            Return p.StandardOutput.ReadToEnd()
         End Using
     End Function
 
@@ -109,6 +110,7 @@ Public MustInherit Class Ui
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        answers.ForEach(Sub(t) t.Dispose())
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
