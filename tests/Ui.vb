@@ -37,8 +37,7 @@ Public MustInherit Class Ui
         Dim until = Date.Now.AddSeconds(seconds)
         Do Until done()
             Assert.True(Date.Now < until, "timed out")
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
+            Pump(0.01)
         Loop
     End Sub
 
