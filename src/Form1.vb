@@ -239,14 +239,14 @@ Public Class Form1
 
         Record.Enabled = False
         Record.Visible = False
-        Me.Opacity = 80
+        Me.Opacity = 0.8
     End Sub
 
     Private Sub StopRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopRec.Click
         CheckBox2.Enabled = True
         CheckBox1.Enabled = True
         ' strDate names the merged file that MediaMerger_Tick writes later.
-        strDate = Date.Now.ToString("ddMMMyyyy_hhmmss")
+        strDate = Date.Now.ToString("ddMMMyyyy_HHmmss")
         ' BW1 polls for this exact text to stop capturing.
         Label4.Text = "Salvando..."
         TopBar.Hide()
@@ -330,11 +330,13 @@ Public Class Form1
 
                 'Mouse
                 If CheckBox1.Checked = True Then
-                    mousex = Windows.Forms.Cursor.Position.X
+                    mousex = Windows.Forms.Cursor.Position.X - xPosPrim
                     mousey = Windows.Forms.Cursor.Position.Y - bdr
                     mousecursor = New Bitmap(My.Resources.mouse)
                     Dim mousecursor2 As Graphics = Graphics.FromImage(BMP2)
                     mousecursor2.DrawImage(mousecursor, mousex, mousey)
+                    mousecursor2.Dispose()
+                    mousecursor.Dispose()
                     ' A bdr changed here only takes effect on the next frame's BitBlt. Example:
                     ' with bdr 152 and the pointer at screen y 170, mousey is 18, which is <= 182,
                     ' so bdr becomes -12 and is clamped to 0. From mousey 690 on, bdr moves down
@@ -394,6 +396,11 @@ Public Class Form1
                 stopwatch1.Reset()
             Next
         Catch ex As Exception
+            ' Capture or the encoder pipe failed: show why, and end both ffmpeg runs as a stop
+            ' does, so that BW2's wait and the merge still finish with what was recorded.
+            SetLabelText(Me.Label4, ex.Message)
+            proc.StandardInput.WriteLine("q")
+            proc2.StandardInput.Close()
         End Try
     End Sub
 
@@ -461,9 +468,11 @@ Public Class Form1
             Label4.Text = "Compilando"
 
             stopwatch1.Start()
-            ' About 100 ms. RunWorkerAsync throws while BW2 is still busy, and the first BW2 run
-            ' sets "Pronto" just before it returns.
-            Do Until stopwatch1.Elapsed.Ticks >= 999999
+            ' At least 100 ms, and until BW2 is no longer busy: RunWorkerAsync throws while it is,
+            ' and the first BW2 run, which sets "Pronto" just before it returns, is marked done by a
+            ' message on this thread, so the wait lets messages through.
+            Do Until stopwatch1.Elapsed.Ticks >= 999999 And Not BW2.IsBusy
+                Application.DoEvents()
             Loop
             stopwatch1.Reset()
 
@@ -530,14 +539,14 @@ Public Class Form1
 
         Dim outputFile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyVideos)
         Dim mResult As New DialogResult()
-        Dim strFilename As String = Date.Now.ToString("ddMMMyyyy_hhmmss") & ".mp4"
+        Dim strFilename As String = Date.Now.ToString("ddMMMyyyy_HHmmss") & ".mp4"
         Dim initDir As String = Environment.GetFolderPath(Environment.SpecialFolder.MyVideos)
 
         With SaveFileDialog1
             .Title = "Salvar vídeo como..."
             .InitialDirectory = initDir
             .FileName = strFilename
-            .Filter = ".mp4|.mp4"
+            .Filter = ".mp4|*.mp4"
             .FilterIndex = 0
         End With
 
@@ -545,7 +554,9 @@ Public Class Form1
 
         If mResult = Windows.Forms.DialogResult.OK Or mResult = Windows.Forms.DialogResult.Yes Then
             outputFile = SaveFileDialog1.FileName
-            System.IO.File.Copy(dirSource & "\Captured\Temp.mp4", outputFile, True)
+            ' The merge into strDate's file may still be running when Save is clicked.
+            proc3.WaitForExit()
+            System.IO.File.Copy(dirSource & "\Captured\" & strDate & ".mp4", outputFile, True)
             Label6.Text = "00:00:00.000"
             Label4.Text = "-------------------"
             Record.Visible = True

@@ -21,7 +21,8 @@ Public Class JobTests
                    All(Of Button)(dialog).Single(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
                End Sub)
         Find(Of Button)(form, "btnSave").PerformClick()
-        Assert.Equal(File.ReadAllBytes(Path.Combine(CapturedDir, "Temp.mp4")), File.ReadAllBytes(target))
+        Dim merged = Directory.GetFiles(CapturedDir, "*.mp4").Single(Function(f) Not f.EndsWith("Temp.mp4"))
+        Assert.Equal(File.ReadAllBytes(merged), File.ReadAllBytes(target))
         Assert.True(Find(Of Button)(form, "Record").Visible)
         Assert.False(Find(Of Button)(form, "btnSave").Visible)
         Assert.False(Find(Of Button)(form, "btnDiscard").Visible)
@@ -110,13 +111,22 @@ Public Class JobTests
     End Sub
 
     <Fact, Trait("Screens", "2")>
-    Public Sub SecondMonitorIsOfferedAndRecordsAtItsSize()
+    Public Sub SecondMonitorIsOfferedAndRecordsItWithThePointer()
+        ShowPatch(Color.Lime, New Rectangle(1280, 0, 1024, 768))
         Dim form = StartForm()
         Dim monitors = Find(Of ComboBox)(form, "cbMonitor")
         Assert.True(monitors.Visible AndAlso Find(Of Label)(form, "lblMonitor").Visible)
         Assert.Equal({"1", "2"}, monitors.Items.Cast(Of String)())
         monitors.SelectedIndex = 1
-        RecordClip(form)
-        Assert.Contains("width=1024|height=768", Streams(Path.Combine(CapturedDir, "Temp.mp4")))
+        Cursor.Position = New Point(1280 + 300, 400)
+        RecordClip(form, 2)
+
+        Dim temp = Path.Combine(CapturedDir, "Temp.mp4")
+        Assert.Contains("width=1024|height=768", Streams(temp))
+        ' A 1024x768 screen is taken from row bdr = (768 - 576) / 2 = 96 on.
+        Using shot = Frame(temp, 1)
+            Assert.True(Near(shot.GetPixel(600, 300), Color.Lime))
+            Assert.True(Near(shot.GetPixel(305, 400 - 96 + 9), Color.FromArgb(32, 32, 32)))
+        End Using
     End Sub
 End Class

@@ -38,4 +38,31 @@ Public Class RecordTests
         Assert.Empty(Process.GetProcessesByName("ffmpeg"))
         Assert.False(Find(Of Button)(form, "StopRec").Visible)
     End Sub
+
+    <Fact>
+    Public Sub MergeStillRunsWhenTheUiIsSlowAsTheWaitEnds()
+        Dim form = StartForm()
+        Dim slowed = False
+        ' A busy moment just as "Pronto" is shown lets the merge timer tick before BW2 is done.
+        AddHandler form.Controls("Label4").TextChanged, Sub()
+                                                             If Not slowed AndAlso form.Controls("Label4").Text = "Pronto" Then
+                                                                 slowed = True
+                                                                 Threading.Thread.Sleep(300)
+                                                             End If
+                                                         End Sub
+        RecordClip(form)
+        Assert.True(slowed)
+    End Sub
+
+    <Fact>
+    Public Sub EncoderEndingMidRecordingShowsTheErrorAndStopStillGivesTheClip()
+        Dim form = StartForm()
+        Find(Of Button)(form, "Record").PerformClick()
+        Pump(2)
+        Run("/usr/bin/pkill", "-INT -f ""^/usr/bin/ffmpeg .*image2pipe""")
+        WaitFor(Function() form.Controls("Label4").Text <> "Gravando", 10)
+        StopAndWait(form)
+        Dim merged = Directory.GetFiles(CapturedDir, "*.mp4").Single(Function(f) Not f.EndsWith("Temp.mp4"))
+        Assert.Contains("codec_name=aac", Streams(merged))
+    End Sub
 End Class
