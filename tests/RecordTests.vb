@@ -15,8 +15,7 @@ Public Class RecordTests
             Assert.True(Near(shot.GetPixel(205, 159), Color.FromArgb(32, 32, 32)))
         End Using
         Assert.True(New FileInfo(Path.Combine(CapturedDir, "CapturedAudio.mp3")).Length > 0)
-        Dim merged = Directory.GetFiles(CapturedDir, "*.mp4").Single(Function(f) Not f.EndsWith("Temp.mp4"))
-        Dim streamsMerged = Streams(merged)
+        Dim streamsMerged = Streams(Merged())
         Assert.Contains("codec_name=h264", streamsMerged)
         Assert.Contains("codec_name=aac", streamsMerged)
         Assert.True(Find(Of Button)(form, "btnSave").Visible)
@@ -62,7 +61,6 @@ Public Class RecordTests
         Run("/usr/bin/pkill", "-INT -f ""^/usr/bin/ffmpeg .*image2pipe""")
         WaitFor(Function() form.Controls("Label4").Text <> "Gravando", 10)
         StopAndWait(form)
-        Dim merged = Directory.GetFiles(CapturedDir, "*.mp4").Single(Function(f) Not f.EndsWith("Temp.mp4"))
-        Assert.Contains("codec_name=aac", Streams(merged))
+        Assert.Contains("codec_name=aac", Streams(Merged()))
     End Sub
 End Class

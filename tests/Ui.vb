@@ -48,6 +48,11 @@ Public MustInherit Class Ui
                     Process.GetProcessesByName("ffmpeg").Length = 0 AndAlso form.Controls("Label4").Text = "Pronto")
     End Sub
 
+    ' The clip that the merge wrote beside Temp.mp4.
+    Protected Function Merged() As String
+        Return Directory.GetFiles(CapturedDir, "*.mp4").Single(Function(f) Not f.EndsWith("Temp.mp4"))
+    End Function
+
     Protected Sub RecordClip(form As Form1, Optional seconds As Double = 1)
         Find(Of Button)(form, "Record").PerformClick()
         Pump(seconds)
