@@ -5,8 +5,8 @@ Imports System.IO
 Public Class Form1
 
     Dim drag As Boolean
-    Dim a As Integer
-    Dim b As Integer
+    Dim dragOffsetX As Integer
+    Dim dragOffsetY As Integer
 
     Dim xPosPrim As Integer = 0
     Dim yPosHPrim As Integer = Screen.PrimaryScreen.Bounds.Height
@@ -126,17 +126,17 @@ Public Class Form1
 
     Private Sub Form1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         drag = True
-        ' The form has no border, so dragging is done here. a and b keep the cursor's offset from
-        ' the form's top-left so the form doesn't jump.
-        a = Windows.Forms.Cursor.Position.X - Me.Left
-        b = Windows.Forms.Cursor.Position.Y - Me.Top
+        ' The form has no border, so dragging is done here. dragOffsetX and dragOffsetY keep the
+        ' cursor's offset from the form's top-left so the form doesn't jump.
+        dragOffsetX = Windows.Forms.Cursor.Position.X - Me.Left
+        dragOffsetY = Windows.Forms.Cursor.Position.Y - Me.Top
     End Sub
 
     Private Sub Form1_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         If drag Then
-            Me.Top = Windows.Forms.Cursor.Position.Y - b
-            Me.Left = Windows.Forms.Cursor.Position.X - a
+            Me.Top = Windows.Forms.Cursor.Position.Y - dragOffsetY
+            Me.Left = Windows.Forms.Cursor.Position.X - dragOffsetX
         End If
 
     End Sub
@@ -506,15 +506,15 @@ Public Class Form1
 
     Private Sub PicTitulo_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles picTitulo.MouseDown
         drag = True
-        a = Windows.Forms.Cursor.Position.X - Me.Left
-        b = Windows.Forms.Cursor.Position.Y - Me.Top
+        dragOffsetX = Windows.Forms.Cursor.Position.X - Me.Left
+        dragOffsetY = Windows.Forms.Cursor.Position.Y - Me.Top
     End Sub
 
     Private Sub PicTitulo_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles picTitulo.MouseMove
 
         If drag Then
-            Me.Top = Windows.Forms.Cursor.Position.Y - b
-            Me.Left = Windows.Forms.Cursor.Position.X - a
+            Me.Top = Windows.Forms.Cursor.Position.Y - dragOffsetY
+            Me.Left = Windows.Forms.Cursor.Position.X - dragOffsetX
         End If
 
     End Sub
@@ -569,15 +569,15 @@ Public Class Form1
 
     Private Sub LblTitulo_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitulo.MouseDown
         drag = True
-        a = Windows.Forms.Cursor.Position.X - Me.Left
-        b = Windows.Forms.Cursor.Position.Y - Me.Top
+        dragOffsetX = Windows.Forms.Cursor.Position.X - Me.Left
+        dragOffsetY = Windows.Forms.Cursor.Position.Y - Me.Top
     End Sub
 
     Private Sub LblTitulo_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitulo.MouseMove
 
         If drag Then
-            Me.Top = Windows.Forms.Cursor.Position.Y - b
-            Me.Left = Windows.Forms.Cursor.Position.X - a
+            Me.Top = Windows.Forms.Cursor.Position.Y - dragOffsetY
+            Me.Left = Windows.Forms.Cursor.Position.X - dragOffsetX
         End If
 
     End Sub
