@@ -307,35 +307,35 @@ Public Class Form1
 
                 Frames = Format(fcounter, "000000")
 
-                Dim screenDC = GetDesktopWindow()
-                Dim screenP = GetWindowDC(screenDC)
-                Dim secondDC = CreateCompatibleDC(screenP)
-                Dim bitM = CreateCompatibleBitmap(screenP, MW, MH)
-                Dim OldBitM = SelectObject(secondDC, bitM)
+                Dim desktopWindow = GetDesktopWindow()
+                Dim desktopDC = GetWindowDC(desktopWindow)
+                Dim memoryDC = CreateCompatibleDC(desktopDC)
+                Dim bitM = CreateCompatibleBitmap(desktopDC, MW, MH)
+                Dim OldBitM = SelectObject(memoryDC, bitM)
                 ' For monitor 2, drawing at x = -xPosPrim with width MW + xPosPrim puts desktop
                 ' column xPosPrim at bitmap column 0. For example, a 1920-wide primary and a
                 ' 1280-wide second screen give dest x -1920 and width 3200. This holds only when
                 ' the second monitor sits directly right of the primary. The source starts bdr
                 ' rows down.
-                BitBlt(secondDC, (0 - xPosPrim), 0, MW + xPosPrim, MH, screenP, 0, bdr, CopyPixelOperation.SourceCopy Or CopyPixelOperation.CaptureBlt)
-                Dim BMP2 = Image.FromHbitmap(bitM)
+                BitBlt(memoryDC, (0 - xPosPrim), 0, MW + xPosPrim, MH, desktopDC, 0, bdr, CopyPixelOperation.SourceCopy Or CopyPixelOperation.CaptureBlt)
+                Dim frameBitmap = Image.FromHbitmap(bitM)
 
                 ' The old bitmap has to be selected back before DeleteObject, because GDI will not
                 ' delete a bitmap still selected into a DC. Image.FromHbitmap has already made its
                 ' own copy.
-                SelectObject(secondDC, OldBitM)
+                SelectObject(memoryDC, OldBitM)
                 DeleteObject(bitM)
-                DeleteDC(secondDC)
-                ReleaseDC(screenDC, screenP)
+                DeleteDC(memoryDC)
+                ReleaseDC(desktopWindow, desktopDC)
 
                 'Mouse
                 If CheckBox1.Checked = True Then
                     mousex = Windows.Forms.Cursor.Position.X - xPosPrim
                     mousey = Windows.Forms.Cursor.Position.Y - bdr
                     mousecursor = New Bitmap(My.Resources.mouse)
-                    Dim mousecursor2 As Graphics = Graphics.FromImage(BMP2)
-                    mousecursor2.DrawImage(mousecursor, mousex, mousey)
-                    mousecursor2.Dispose()
+                    Dim frameGraphics As Graphics = Graphics.FromImage(frameBitmap)
+                    frameGraphics.DrawImage(mousecursor, mousex, mousey)
+                    frameGraphics.Dispose()
                     mousecursor.Dispose()
                     ' A bdr changed here only takes effect on the next frame's BitBlt. Example:
                     ' with bdr 152 and the pointer at screen y 170, mousey is 18, which is <= 182,
@@ -356,7 +356,7 @@ Public Class Form1
                     End If
                 End If
 
-                BMP2.Save(bw.BaseStream, Imaging.ImageFormat.Bmp)
+                frameBitmap.Save(bw.BaseStream, Imaging.ImageFormat.Bmp)
                 ' Label4's text is the stop signal set by StopRec_Click, so both strings must stay
                 ' identical or recording never ends. The current frame has already been written.
                 ' Closing the writer then ends proc2's stdin so it finishes Temp.mp4, and "q"
@@ -364,7 +364,7 @@ Public Class Form1
                 If Label4.Text = "Salvando..." Then
 
 
-                    BMP2.Dispose()
+                    frameBitmap.Dispose()
                     GC.Collect()
                     bw.Close()
 
@@ -381,7 +381,7 @@ Public Class Form1
                 fcounter = fcounter + 1
                 wrr = wrr + 1
 
-                BMP2.Dispose()
+                frameBitmap.Dispose()
                 GC.Collect()
 
                 SetLabelText2(Me.Label6, stopwatch2.Elapsed.ToString("hh\:mm\:ss\.fff"))
