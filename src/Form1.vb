@@ -28,7 +28,7 @@ Public Class Form1
     Dim proc2 As New Process
     Dim proc3 As New Process
     Dim proc4 As New Process
-    Dim BMP3 As New Bitmap(1, 1)
+    Dim lockCheckBitmap As New Bitmap(1, 1)
     Dim audiostr As String = "Stereo Mix (Realtek High Defini"
     Dim istr As System.IO.FileStream
     Dim stopwatch1 As New Stopwatch
@@ -184,7 +184,7 @@ Public Class Form1
         Try
             ' Writing a 1x1 bitmap over Temp.mp4 fails if another program holds the file open, so
             ' recording stops here before any ffmpeg is started.
-            BMP3.Save(dirSource & "\Captured\Temp.mp4")
+            lockCheckBitmap.Save(dirSource & "\Captured\Temp.mp4")
         Catch ex As Exception
             BottomBar.Size = New Size(1280, BottomBar.Height - 30)
             MsgBox("Temp.mp4 está em uso. Feche o arquivo e tente novamente.")
