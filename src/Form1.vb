@@ -405,7 +405,7 @@ Public Class Form1
     End Sub
 
     Private Sub BW1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BW1.ProgressChanged
-        Label2.Text = Convert.ToString(Frames)
+        Label2.Text = Frames
 
         If CheckBox1.Checked = True Then
             BottomBar.Size = New Size(1280, 304)
